@@ -1,0 +1,2 @@
+Partial Class DataSetMany
+End Class
