@@ -111,7 +111,7 @@ Public Class RDLDocumenterDesignerTests
                                             Check(editor, "Title", True)
                                             Return True
                                         End Function)
-                      User.Click(editor, "OK_Button")
+                      u.Press(editor, "OK_Button")
                   End Sub,
                   Sub() RunVerb(designer, "Document"))
         Assert.Equal({"Author" & vbTab & "Jane|Indeterminate", "*Report" & vbTab & "|Indeterminate", "Table1" & vbTab & "|Unchecked",
@@ -148,7 +148,7 @@ Public Class RDLDocumenterDesignerTests
                       User.Click(editor, "EditSelected")
                       u.Type(u.Dialog(Of InputTextBox)(), "One row a sale")
                       listed = User.OnUI(editor, Function() Rows(editor))
-                      User.Click(editor, "OK_Button")
+                      u.Press(editor, "OK_Button")
                   End Sub,
                   Sub() RunVerb(designer, "Document"))
         Assert.Contains("You cannot use the name Table1", refused)
@@ -174,7 +174,7 @@ Public Class RDLDocumenterDesignerTests
                                         End Function)
                       User.Click(editor, "EditSelected")
                       u.Type(u.Dialog(Of InputTextBox)(), "Totals")
-                      User.Click(editor, "Cancel_Button")
+                      u.Press(editor, "Cancel_Button")
                   End Sub,
                   Sub() RunVerb(designer, "Document"))
         Assert.Contains("Table1" & vbTab & "|Unchecked", listed)

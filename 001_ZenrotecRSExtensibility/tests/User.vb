@@ -84,6 +84,12 @@ Public Class User
         control.BeginInvoke(New MethodInvoker(Sub() CType(control.Controls.Find(name, True)(0), Button).PerformClick()))
     End Sub
 
+    ''' <summary>Presses a button that closes the dialog, and waits until it has closed.</summary>
+    Public Sub Press(ByVal dialog As Form, ByVal name As String)
+        Click(dialog, name)
+        Gone(dialog)
+    End Sub
+
     ''' <summary>Waits for a message box, answers it and returns "caption: text".</summary>
     Public Function Message(Optional ByVal answer As DialogResult = DialogResult.OK) As String
         Dim box As Form = WaitFor(Function(f) f.GetType().Name = "MessageBoxForm", "message box")
