@@ -6,8 +6,6 @@ Imports System.Data.Common
 Imports Mono.Data.Sqlite
 
 Public Class SqlCeConnection
-    Implements IDisposable
-
     Friend ReadOnly Connection As New SqliteConnection
     Private _connectionString As String = ""
 
@@ -41,10 +39,6 @@ Public Class SqlCeConnection
 
     Public Sub Close()
         Connection.Close()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Connection.Dispose()
     End Sub
 End Class
 
