@@ -44,11 +44,15 @@ Public Class RDLDocumenterDesignerTests
         Return Enumerable.Range(0, list.Items.Count).Select(Function(i) list.Items(i).ToString() & "|" & list.GetItemCheckState(i).ToString()).ToList()
     End Function
 
+    ''' <summary>Selects the item's row and checks or unchecks it, on the editor's thread.</summary>
     Private Shared Sub Check(ByVal editor As Form, ByVal name As String, ByVal checked As Boolean)
-        Dim list As CheckedListBox = User.FindAll(Of CheckedListBox)(editor).First()
-        Dim row As Integer = Enumerable.Range(0, list.Items.Count).First(Function(i) list.Items(i).ToString().StartsWith(name & vbTab))
-        list.SelectedIndex = row
-        list.SetItemChecked(row, checked)
+        User.OnUI(editor, Function()
+                              Dim list As CheckedListBox = User.FindAll(Of CheckedListBox)(editor).First()
+                              Dim row As Integer = Enumerable.Range(0, list.Items.Count).First(Function(i) list.Items(i).ToString().StartsWith(name & vbTab))
+                              list.SelectedIndex = row
+                              list.SetItemChecked(row, checked)
+                              Return True
+                          End Function)
     End Sub
 
     <Fact>
@@ -106,11 +110,8 @@ Public Class RDLDocumenterDesignerTests
         User.Play(Sub(u)
                       Dim editor As RDLDocumenterPropertiesEditor = u.Dialog(Of RDLDocumenterPropertiesEditor)()
                       listed = User.OnUI(editor, Function() Rows(editor))
-                      User.OnUI(editor, Function()
-                                            Check(editor, "Table1", True)
-                                            Check(editor, "Title", True)
-                                            Return True
-                                        End Function)
+                      Check(editor, "Table1", True)
+                      Check(editor, "Title", True)
                       u.Press(editor, "OK_Button")
                   End Sub,
                   Sub() RunVerb(designer, "Document"))
@@ -141,10 +142,7 @@ Public Class RDLDocumenterDesignerTests
                       Dim notes As InputTextBox = u.Dialog(Of InputTextBox)()
                       before = User.OnUI(notes, Function() User.FindAll(Of TextBox)(notes).First().Text)
                       u.Type(notes, "Jane Doe")
-                      User.OnUI(editor, Function()
-                                            Check(editor, "Table1", False)
-                                            Return True
-                                        End Function)
+                      Check(editor, "Table1", False)
                       User.Click(editor, "EditSelected")
                       u.Type(u.Dialog(Of InputTextBox)(), "One row a sale")
                       listed = User.OnUI(editor, Function() Rows(editor))
@@ -168,10 +166,7 @@ Public Class RDLDocumenterDesignerTests
         User.Play(Sub(u)
                       Dim editor As RDLDocumenterPropertiesEditor = u.Dialog(Of RDLDocumenterPropertiesEditor)()
                       listed = User.OnUI(editor, Function() Rows(editor))
-                      User.OnUI(editor, Function()
-                                            Check(editor, "Table10", False)
-                                            Return True
-                                        End Function)
+                      Check(editor, "Table10", False)
                       User.Click(editor, "EditSelected")
                       u.Type(u.Dialog(Of InputTextBox)(), "Totals")
                       u.Press(editor, "Cancel_Button")
