@@ -60,7 +60,7 @@ Namespace Drawing
 
         Public ReadOnly Property Pixels() As Integer
             Get
-                Return CInt(Math.Round(RdlSize.ToPoints(_text) * 96 / 72))
+                Return New Unit(RdlSize.ToPoints(_text)).Pixels
             End Get
         End Property
 
