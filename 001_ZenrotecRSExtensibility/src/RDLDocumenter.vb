@@ -127,6 +127,7 @@ Public Class RDLDocumenter
          ' The brush is rebuilt only when ForeColor differs from the colour it was made with, so
          ' repeated paints reuse it.
          If IsNothing(_brush) OrElse Not Me.ForeColor.Equals(Me._currentColor) Then
+            If Not IsNothing(_brush) Then _brush.Dispose()
             _brush = New SolidBrush(Me.ForeColor)
             _currentColor = ForeColor
          End If
@@ -212,9 +213,10 @@ Public Class RDLDocumenterDesigner
          End If
       End Get
       Set(ByVal Value As Boolean)
-         ' Compared with the control's flag, not the stored property; when they already agree
-         ' nothing is written, including the background colour.
-         If Value <> Me._documenter.ShowValue Then
+         ' Compared with the stored property, not the control's flag, which a designer of an item
+         ' loaded from a report has not read yet; when they already agree nothing is written,
+         ' including the background colour.
+         If Value <> Me.ShowValue Then
             Me._documenter.ShowValue = Value
             SetCustomProperty("ShowValue", Value.ToString)
             Dim rColor As Microsoft.ReportDesigner.Drawing.ReportColor = Nothing
@@ -295,8 +297,10 @@ Public Class RDLDocumenterDesigner
       Me._documenter.Height = Me.Height.Pixels
       Me._documenter.Width = Me.Width.Pixels
       ' The family is always generic sans serif; only the size comes from the style, converted to
-      ' pixels.
+      ' pixels. The font it replaces is released, unless it is the shared default one.
+      Dim oldFont As Font = Me._documenter.Font
       Me._documenter.Font = New Font(FontFamily.GenericSansSerif, Me.Style.FontSize.Pixels)
+      If oldFont IsNot Control.DefaultFont Then oldFont.Dispose()
       Me._documenter.ForeColor = Me.Style.Color.ColorRgb
       Me._documenter.ShowValue = Me.ShowValue
       If Me.ShowValue Then
@@ -398,6 +402,7 @@ Public Class RDLDocumenterDesigner
             ' report modified only then.
             CType(Site.GetService(GetType(System.ComponentModel.Design.IComponentChangeService)), System.ComponentModel.Design.IComponentChangeService).OnComponentChanged(Me, Nothing, Nothing, Nothing)
          End If
+         editor.Dispose()
          editor = Nothing
       Else
          MessageBox.Show("Not supported")

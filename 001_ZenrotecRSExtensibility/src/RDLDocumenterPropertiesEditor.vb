@@ -148,7 +148,7 @@ Public Class RDLDocumenterPropertiesEditor
 
     Private Sub AddCustom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddCustom.Click
 
-        Dim newone As String = InputBox("New", "Type your new Custom Item name here [must not be the same as any layout item name]")
+        Dim newone As String = InputBox("Type your new Custom Item name here [must not be the same as any layout item name]", "New")
         If Not IsNothing(newone) AndAlso newone.Length > 0 Then
             ' Layout component names are reserved. ComponentCollection returns Nothing when no
             ' component has this name.
@@ -233,6 +233,7 @@ Public Class RDLDocumenterPropertiesEditor
             SetCustomProperty(_rdldocPrefix & k, v)
         End If
 
+        e.Dispose()
         e = Nothing
     End Sub
 

@@ -61,8 +61,10 @@ Public Class RDLDocumenterRenderer
         ' use the font size from the component, but always render using a 
         ' framework sans-serif font, because the designer viewer renders
         ' the documenter in the same way -- just on a screen DC rather than
-        ' a printer DC
+        ' a printer DC. The font it replaces is released, unless it is the shared default one.
+        Dim oldFont As Font = _documenter.Font
         _documenter.Font = New Font(FontFamily.GenericSansSerif, CSng(CType(_cri.Style.Item("FontSize"), ReportSize).ToPoints))
+        If oldFont IsNot Control.DefaultFont Then oldFont.Dispose()
     End Sub
     Public Function Process() As ChangeType Implements ICustomReportItem.Process
 
@@ -80,6 +82,8 @@ Public Class RDLDocumenterRenderer
         End If
         ' otherwise produce a white rectangle....
         bm.Save(io, ImageFormat.Bmp)
+        gr.Dispose()
+        bm.Dispose()
         ' Ensure that our memory stream is ready to be used again
         io.Position = 0
 
@@ -87,6 +91,7 @@ Public Class RDLDocumenterRenderer
         _image = New Microsoft.ReportingServices.ReportRendering.Image(_cri.Name, _cri.ID)
         _image.MIMEType = "image/bmp"
         _image.ImageData = io.ToArray
+        io.Dispose()
         ' Clip cuts the image at the item's bounds instead of scaling it.
         _image.Sizing = Microsoft.ReportingServices.ReportRendering.Image.Sizings.Clip
         ' return Contents, since this could change the height of the report item!
@@ -102,7 +107,7 @@ Public Class RDLDocumenterRenderer
         Dim prop As CustomProperty = properties.Item(name)
         If prop Is Nothing Then
             Return defaultvalue.ToString
-        ElseIf TypeOf prop.Value Is String AndAlso CStr(prop.Value) = "" Then
+        ElseIf prop.Value Is Nothing OrElse (TypeOf prop.Value Is String AndAlso CStr(prop.Value) = "") Then
             Return defaultvalue.ToString
         Else
             Return prop.Value.ToString

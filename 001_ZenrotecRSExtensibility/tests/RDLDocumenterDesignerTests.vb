@@ -78,6 +78,14 @@ Public Class RDLDocumenterDesignerTests
         Assert.Equal(Color.AliceBlue, designer.Style.BackgroundColor.ColorRgb)
         Assert.Contains(designer, changed)
         Assert.True(InkRowsOf(designer) > 0)
+
+        ' An item loaded from a report that hides it: the new designer has not read the item yet.
+        Dim loaded As New RDLDocumenterDesigner
+        designer.Site.Container.Add(loaded, "RDLDocumenter2")
+        loaded.CustomProperties("ShowValue") = "False"
+        RunVerb(loaded, "Reset Defaults")
+        Assert.Equal("True", loaded.CustomProperties("ShowValue"))
+        Assert.True(InkRowsOf(loaded) > 0)
     End Sub
 
     Private Shared Function InkRowsOf(ByVal designer As RDLDocumenterDesigner) As Integer
@@ -130,7 +138,7 @@ Public Class RDLDocumenterDesignerTests
         Dim listed As List(Of String) = Nothing
         User.Play(Sub(u)
                       Dim editor As RDLDocumenterPropertiesEditor = u.Dialog(Of RDLDocumenterPropertiesEditor)()
-                      Dim nameBox As Func(Of Form, Boolean) = Function(f) f.Text.StartsWith("Type your new Custom Item name")
+                      Dim nameBox As Func(Of Form, Boolean) = Function(f) f.Text = "New"
                       User.Click(editor, "AddCustom")
                       u.Type(u.WaitFor(nameBox, "name box"), "Table1")
                       refused = u.Message()
