@@ -243,10 +243,10 @@ Public Class Form1
             Xslt1.Load(xsltTransform)
             xsltTransform.Close()
             xsltTransform = Nothing
-        End If
 
-        strm.Close()
-        strm.Dispose()
+            strm.Close()
+            strm.Dispose()
+        End If
         strm = Nothing
 
     End Sub
@@ -254,6 +254,7 @@ Public Class Form1
     Private Sub LoadDocRDLtoCEServer(ByVal source As Object, ByVal target As Object)
 
         Dim command As SqlServerCe.SqlCeCommand = Nothing
+        Dim transaction As SqlServerCe.SqlCeTransaction = Nothing
         Dim ColObject As DataColumnCollection
         Dim insertCommand As String = _
             " insert into RDLDocPrimary " & _
@@ -271,6 +272,10 @@ Public Class Form1
             command.Parameters.AddWithValue("@SourceFile", CStr(source))
             command.Connection = SqlCeConnection1
             command.Connection.Open()
+            ' The delete and the inserts are kept together or not at all, so a failed load leaves
+            ' the rows stored before.
+            transaction = command.Connection.BeginTransaction()
+            command.Transaction = transaction
             command.ExecuteNonQuery()
 
             ' DataSet1 holds the rows that DisplayReport has just read from the docRDL.xml file.
@@ -293,9 +298,11 @@ Public Class Form1
                 command.CommandText = workcommand
                 command.ExecuteNonQuery()
             Next
+            transaction.Commit()
 
 
         Catch ex As Exception
+            If IsNothing(transaction) = False Then transaction.Rollback()
             MessageBox.Show("Attempt to autoload docXML from " & target & "to " & vbCr & _
                            "CE database " & My.Settings.RDLDocCompactDatabase & " failed. " & vbCr & vbCr & _
                            "You may need to revise the connection information" & vbCr & _

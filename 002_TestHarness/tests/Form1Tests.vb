@@ -71,6 +71,8 @@ Public Class Form1Tests
     Public Sub CreatingAgainReplacesTheStoredRowsAndAFileThatIsNotAnRdlIsRefused()
         Using New WorkFolder()
             File.WriteAllText(Work("Notes.rdl"), "<Notes>not a report</Notes>")
+            File.WriteAllText(Work("Text.xslt"), "<xsl:stylesheet version=""1.0"" xmlns:xsl=""http://www.w3.org/1999/XSL/Transform"">" &
+                              "<xsl:output method=""text""/><xsl:template match=""/"">no rows</xsl:template></xsl:stylesheet>")
             Run(AddressOf CreateAgainScript)
             Assert.Equal(Documented.Length, StoredRows(Work("Documented.rdl")))
             Assert.False(File.Exists(Work("Notes.docRDL.xml")))
@@ -83,6 +85,12 @@ Public Class Form1Tests
         User.NoDialog(window)
         ClickAndPick(u, window, "Button1", Work("Documented.rdl"))
         User.NoDialog(window)
+        ' Output that can't be shown: the load into the database fails, and the stored rows stay.
+        ClickAndPick(u, window, "Button0", Work("Text.xslt"))
+        User.NoDialog(window)
+        ClickAndPick(u, window, "Button1", Work("Documented.rdl"))
+        Assert.Contains("Could not load the file you chose", u.Message())
+        Assert.Contains("Xml-CE autoload failed!", u.Message())
         ClickAndPick(u, window, "Button1", Work("Notes.rdl"))
         Assert.Contains("does not appear to be a valid RDL/RDLC file", u.Message())
     End Sub

@@ -40,6 +40,26 @@ Public Class SqlCeConnection
     Public Sub Close()
         Connection.Close()
     End Sub
+
+    Public Function BeginTransaction() As SqlCeTransaction
+        Return New SqlCeTransaction(Connection.BeginTransaction())
+    End Function
+End Class
+
+Public Class SqlCeTransaction
+    Friend ReadOnly Transaction As SqliteTransaction
+
+    Friend Sub New(ByVal transaction As SqliteTransaction)
+        Me.Transaction = transaction
+    End Sub
+
+    Public Sub Commit()
+        Transaction.Commit()
+    End Sub
+
+    Public Sub Rollback()
+        Transaction.Rollback()
+    End Sub
 End Class
 
 Public Class SqlCeCommand
@@ -68,6 +88,12 @@ Public Class SqlCeCommand
         Set(ByVal value As SqlCeConnection)
             _connection = value
             Command.Connection = value.Connection
+        End Set
+    End Property
+
+    Public WriteOnly Property Transaction() As SqlCeTransaction
+        Set(ByVal value As SqlCeTransaction)
+            Command.Transaction = value.Transaction
         End Set
     End Property
 
