@@ -40,7 +40,7 @@ Public Class RDLDocumenterPropertiesEditor
         ' Add any initialization after the InitializeComponent() call.
 
         _host = host
-        _components = CType(host, IDesignerHost).Container.Components
+        _components = host.Container.Components
         _report = CType(_components.Item("*Report"), Component)
         _documenterCustomProperties = props
         _doc = doc
