@@ -198,7 +198,7 @@ Public Class Form1
     End Sub
 
     Private Sub InitializeViewer(ByVal tsReport As String)
-        Dim dFix As Object = New ReportDataSource()
+        Dim dFix As New ReportDataSource()
 
         ' Reset drops the data sources, so exactly one matching source is added again below.
         ReportViewer1.Reset()
@@ -226,7 +226,7 @@ Public Class Form1
             dFix.Value = rdlDocPrimaryBindingSource
         End If
 
-        ReportViewer1.LocalReport.DataSources.Add(CType(dFix, ReportDataSource))
+        ReportViewer1.LocalReport.DataSources.Add(dFix)
 
     End Sub
 
