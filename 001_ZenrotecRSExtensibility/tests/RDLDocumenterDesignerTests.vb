@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
 
-''' <summary>The item in Report Designer (L2) and documenting the report (L3).</summary>
+''' <summary>The item in Report Designer and documenting the report.</summary>
 Public Class RDLDocumenterDesignerTests
 
     ''' <summary>A designer sited as Report Designer sites it: in the report's design host, beside its layout items.</summary>

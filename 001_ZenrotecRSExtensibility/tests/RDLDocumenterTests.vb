@@ -2,7 +2,7 @@ Imports Microsoft.ReportingServices.ReportRendering
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>The documenter control (L1) and its report-server renderer (L4).</summary>
+''' <summary>The documenter control and its report-server renderer.</summary>
 Public Class RDLDocumenterTests
 
     ''' <summary>How many rows of the picture hold a pixel close to the colour.</summary>

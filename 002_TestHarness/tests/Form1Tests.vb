@@ -3,7 +3,7 @@ Imports Mono.Data.Sqlite
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The program's jobs T1-T6, each played as its user plays it. Every script runs inside the
+''' The program's jobs, each played as its user plays it. Every script runs inside the
 ''' program's own application domain, so it reads the work folder from the current directory.
 ''' </summary>
 Public Class Form1Tests
